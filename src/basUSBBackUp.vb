@@ -265,6 +265,7 @@ Module basUSBBackUp
             rErrMsg = "MDBGetUserKengen.でエラーがあました."
             rErrMsg += ControlChars.NewLine + " " + ex.Message
         Finally
+            If rDR IsNot Nothing Then rDR.Close()
             rCmd.Dispose()
         End Try
 

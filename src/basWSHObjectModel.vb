@@ -64,12 +64,13 @@ Module basWSHObjectModel
             wshCutObject.IconLocation = System.Windows.Forms.Application.ExecutablePath + ",0"
             'ショートカットファイル(.lnk)の保存
             wshCutObject.Save()
-            '解放
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
 
         Catch ex As Exception
 
+        Finally
+            '解放
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshShell)
         End Try
 
     End Sub
@@ -119,12 +120,13 @@ Module basWSHObjectModel
             wshCutObject.IconLocation = strFile + ",0"
             'ショートカットファイル(.lnk)の保存
             wshCutObject.Save()
-            '解放
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
 
         Catch ex As Exception
 
+        Finally
+            '解放
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshCutObject)
+            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wshShell)
         End Try
 
     End Sub
@@ -225,8 +227,11 @@ Module basWSHObjectModel
                 Next
             End If
         Catch ex As Exception
-            ' On an exception the count gathered so far still decides the result.
+            ' On an exception the message is shown, and the count gathered so far still decides
+            ' the result.
             rMsgErr = "pAppPrevInstanceUser.でエラーがありました."
+            rMsgErr += ControlChars.NewLine + " " + ex.Message
+            MessageBox.Show(rMsgErr, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
 
         End Try

@@ -174,7 +174,7 @@ Public Class frmUserMnt
         If e.Index = -1 Then Exit Sub
         ' 表示文字列を取得
         Try
-            Dim itemBrush As System.Drawing.Brush = New SolidBrush(lstUser.ForeColor)
+            Dim itemBrush As System.Drawing.SolidBrush = New SolidBrush(lstUser.ForeColor)
             Dim itemText As String = CStr(lstUser.Items.Item(e.Index))
 
 
@@ -185,7 +185,7 @@ Public Class frmUserMnt
             If itemText.IndexOf(pMSG_無効) = -1 Or (e.State And DrawItemState.Selected) <> 0 Then
 
             ElseIf itemText.IndexOf(pMSG_無効) > -1 Then
-                itemBrush = Brushes.White
+                itemBrush.Color = Color.White
                 e.Graphics.FillRectangle(Brushes.Gray, _
                             New RectangleF(e.Bounds.X, e.Bounds.Y, _
                             e.Bounds.Width, e.Bounds.Height))
@@ -196,6 +196,7 @@ Public Class frmUserMnt
                itemBrush, _
                New RectangleF(e.Bounds.X, e.Bounds.Y, _
                               e.Bounds.Width, e.Bounds.Height))
+            itemBrush.Dispose()
 
             e.DrawFocusRectangle()
         Catch ex As Exception
@@ -342,6 +343,7 @@ Public Class frmUserMnt
             strError &= vbCrLf & "でエラーがありました."
             MessageBox.Show(Me, strError, "確認", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
+            If objDR IsNot Nothing Then objDR.Close()
             objCommand.Dispose()
             objCommand = Nothing
         End Try
