@@ -177,7 +177,7 @@ Module basUSBBackUp
                 ' Only the first matching row is read if user_name appears more than once.
                 rDR.Read()     ' 最初について利用可能
                 ' A flag of 0 disables the user, whatever the stored permission is.
-                If basComm.pIn2Number(rDR("有効無効フラグ")) = 0 Then
+                If basComm.pIn2Number(rDR("有効無効フラグ")) = pINT_無効 Then
                     pMDBGetUserKengen = enumKengen.e99無効
                 Else
                     ' The stored number is cast without a range check, so a value outside the enum

@@ -301,14 +301,14 @@ Public Class frmUserMnt
 
                     '権限区分の翻訳
                     Select Case pIn2Number(objDR.Item("権限区分"))
-                        Case 0 '一般利用
+                        Case enumKengen.e00User '一般利用
                             strTypeInfo = pAddRightSpace(pMSG_00一般利用, intCol2Offset)
                             blnNoDisp = True
-                        Case 3 '保存設定可
+                        Case enumKengen.e03Master '保存設定可
                             strTypeInfo = pAddRightSpace(pMSG_03保存設定可, intCol2Offset)
-                        Case 9 '管理者
+                        Case enumKengen.e09Admin '管理者
                             strTypeInfo = pAddRightSpace(pMSG_09管理者, intCol2Offset)
-                        Case 99 '割当利用不可
+                        Case enumKengen.e99無効 '割当利用不可
                             strTypeInfo = pAddRightSpace(pMSG_99利用不可, intCol2Offset)
                     End Select
 
@@ -378,16 +378,16 @@ Public Class frmUserMnt
             ' 権限区分(int) 0:一般, 3:保存設定可, 9:管理者, 99:利用不可
             '--------------------------------------------------------------------------
             If rdoUser.Checked Then
-                strSQL &= "  権限区分 = " & (0).ToString
+                strSQL &= "  権限区分 = " & CInt(enumKengen.e00User).ToString
             ElseIf rdoSave.Checked Then
-                strSQL &= "  権限区分 = " & (3).ToString
+                strSQL &= "  権限区分 = " & CInt(enumKengen.e03Master).ToString
             Else
                 If rdoAdmin.Checked Then
-                    strSQL &= "  権限区分 = " & (9).ToString
+                    strSQL &= "  権限区分 = " & CInt(enumKengen.e09Admin).ToString
                 Else
                     ' This branch is also reached when no level button is checked, as after
                     ' SetDefaultBody, so that state writes 99.
-                    strSQL &= "  権限区分 = " & (99).ToString
+                    strSQL &= "  権限区分 = " & CInt(enumKengen.e99無効).ToString
                 End If
             End If
 
