@@ -1,7 +1,3 @@
-Imports Microsoft.VisualBasic.FileIO.SpecialDirectories
-
-Imports System.Management
-
 ''' <summary>
 ''' Shared state for the program: the open database connection, this machine's computer name, the
 ''' current user name and that user's permission level.

@@ -1,5 +1,3 @@
-Imports System
-Imports System.IO
 Imports System.Management
 
 
@@ -159,7 +157,6 @@ Module basWSHObjectModel
         ' 重複起動している数 (-1で初めて起動している)
         Dim rMultipleAPS As Integer = -1
 
-        Dim rBLNFind As Boolean = False
         ' ユーザーの重複起動数
         Dim rCnt As Integer = 0
 
@@ -173,7 +170,6 @@ Module basWSHObjectModel
         Dim rProcessID As String = ""
         Dim rCnt2 As Integer = 0
         Dim rOwner As String = ""
-        Dim rOwnerProcessName As String = ""
 
         Dim rArrayOwners As String() = Nothing
         ' Two elements are needed because GetOwner fills [0] with the user name and [1] with the

@@ -191,7 +191,7 @@ Public Class frmUserMnt
                             e.Bounds.Width, e.Bounds.Height))
             End If
 
-            e.Graphics.DrawString(CStr(lstUser.Items.Item(e.Index)), _
+            e.Graphics.DrawString(itemText, _
                e.Font, _
                itemBrush, _
                New RectangleF(e.Bounds.X, e.Bounds.Y, _
@@ -358,7 +358,6 @@ Public Class frmUserMnt
     Private Function MDBUpdateUser() As eRetCode
         Dim lngRetCode As eRetCode = eRetCode.failed
         Dim objCommand As OleDbCommand = New OleDbCommand
-        Dim objDR As OleDbDataReader = Nothing
         Dim strSQL As String = ""
         Dim strError As String = ""
         ' The row is chosen by the name shown in lblUserName, not by the list item. Every row with
