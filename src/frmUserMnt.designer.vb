@@ -30,7 +30,7 @@ Partial Class frmUserMnt
         Me.Label3 = New System.Windows.Forms.Label()
         Me.rdoUpdate = New System.Windows.Forms.RadioButton()
         Me.rdoNew = New System.Windows.Forms.RadioButton()
-        Me.panBpdy = New System.Windows.Forms.Panel()
+        Me.panBody = New System.Windows.Forms.Panel()
         Me.rdoSave = New System.Windows.Forms.RadioButton()
         Me.rdoInvalid = New System.Windows.Forms.RadioButton()
         Me.rdoUser = New System.Windows.Forms.RadioButton()
@@ -49,7 +49,7 @@ Partial Class frmUserMnt
         Me.lstUser = New System.Windows.Forms.ListBox()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.objStatus.SuspendLayout()
-        Me.panBpdy.SuspendLayout()
+        Me.panBody.SuspendLayout()
         Me.SuspendLayout()
         '
         'objStatus
@@ -101,26 +101,26 @@ Partial Class frmUserMnt
         Me.rdoNew.Text = "新規"
         Me.rdoNew.UseVisualStyleBackColor = False
         '
-        'panBpdy
+        'panBody
         '
-        Me.panBpdy.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.panBpdy.Controls.Add(Me.rdoSave)
-        Me.panBpdy.Controls.Add(Me.rdoInvalid)
-        Me.panBpdy.Controls.Add(Me.rdoUser)
-        Me.panBpdy.Controls.Add(Me.rdoAdmin)
-        Me.panBpdy.Controls.Add(Me.chkInvalid)
-        Me.panBpdy.Controls.Add(Me.lblUserName)
-        Me.panBpdy.Controls.Add(Me.Label1)
-        Me.panBpdy.Controls.Add(Me.cmdUpdate)
-        Me.panBpdy.Controls.Add(Me.cmdCancel)
-        Me.panBpdy.Controls.Add(Me.lblModeNew)
-        Me.panBpdy.Controls.Add(Me.lblModeRef)
-        Me.panBpdy.Controls.Add(Me.lblModeUpdate)
-        Me.panBpdy.Controls.Add(Me.lblModeDelete)
-        Me.panBpdy.Location = New System.Drawing.Point(7, 43)
-        Me.panBpdy.Name = "panBpdy"
-        Me.panBpdy.Size = New System.Drawing.Size(480, 129)
-        Me.panBpdy.TabIndex = 85
+        Me.panBody.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.panBody.Controls.Add(Me.rdoSave)
+        Me.panBody.Controls.Add(Me.rdoInvalid)
+        Me.panBody.Controls.Add(Me.rdoUser)
+        Me.panBody.Controls.Add(Me.rdoAdmin)
+        Me.panBody.Controls.Add(Me.chkInvalid)
+        Me.panBody.Controls.Add(Me.lblUserName)
+        Me.panBody.Controls.Add(Me.Label1)
+        Me.panBody.Controls.Add(Me.cmdUpdate)
+        Me.panBody.Controls.Add(Me.cmdCancel)
+        Me.panBody.Controls.Add(Me.lblModeNew)
+        Me.panBody.Controls.Add(Me.lblModeRef)
+        Me.panBody.Controls.Add(Me.lblModeUpdate)
+        Me.panBody.Controls.Add(Me.lblModeDelete)
+        Me.panBody.Location = New System.Drawing.Point(7, 43)
+        Me.panBody.Name = "panBody"
+        Me.panBody.Size = New System.Drawing.Size(480, 129)
+        Me.panBody.TabIndex = 85
         '
         'rdoSave
         '
@@ -327,7 +327,7 @@ Partial Class frmUserMnt
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.rdoUpdate)
         Me.Controls.Add(Me.rdoNew)
-        Me.Controls.Add(Me.panBpdy)
+        Me.Controls.Add(Me.panBody)
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.cmdClose)
         Me.Controls.Add(Me.lstUser)
@@ -342,8 +342,8 @@ Partial Class frmUserMnt
         Me.Text = "ユーザーメンテ"
         Me.objStatus.ResumeLayout(False)
         Me.objStatus.PerformLayout()
-        Me.panBpdy.ResumeLayout(False)
-        Me.panBpdy.PerformLayout()
+        Me.panBody.ResumeLayout(False)
+        Me.panBody.PerformLayout()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -354,7 +354,7 @@ Partial Class frmUserMnt
     Friend WithEvents Label3 As Label
     Friend WithEvents rdoUpdate As RadioButton
     Friend WithEvents rdoNew As RadioButton
-    Friend WithEvents panBpdy As Panel
+    Friend WithEvents panBody As Panel
     Friend WithEvents rdoInvalid As RadioButton
     Friend WithEvents rdoUser As RadioButton
     Friend WithEvents rdoAdmin As RadioButton

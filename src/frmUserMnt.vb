@@ -133,7 +133,7 @@ Public Class frmUserMnt
         End If
 
         lblUserName.Text = strBuff(0).Trim
-        ' Every branch checks rdoUser first and then the target button. The buttons share panBpdy,
+        ' Every branch checks rdoUser first and then the target button. The buttons share panBody,
         ' so setting the later one to True unchecks the others. Text that matches none of the four
         ' leaves the previous user's buttons unchanged.
         Select Case strBuff(1).Trim
